@@ -625,6 +625,9 @@ Public Class Form1
         RemoveHandler SystemEvents.SessionSwitch, AddressOf SessionSwitch_Event
         RemoveHandler SystemEvents.PowerModeChanged, AddressOf SystemEvents_PowerModeChanged
         RemoveHandler SystemEvents.UserPreferenceChanged, AddressOf SystemEvents_UserPreferenceChanged
+        ' Hidden here so that no tray icon is left for Mono to remove after its X connection is closed,
+        ' which crashes or hangs the exit.
+        NotifyIcon1.Visible = False
     End Sub
 
     Private Sub PowerModeCheckBox_CheckedChanged(sender As Object, e As EventArgs) Handles PowerModeCheckBox.CheckedChanged
