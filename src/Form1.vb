@@ -169,7 +169,7 @@ Public Class Form1
                 Me.Text = "Unsleeping - Paused (On Battery Power)"
             ' Any value with the user bit set outranks the battery state, and only the text is
             ' updated here.
-            Case 4 To +7
+            Case 4 To 7
                 NotifyIcon1.Text = "Unsleeping - Paused (By User)"
                 Me.Text = "Unsleeping - Paused (By User)"
         End Select
