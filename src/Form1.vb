@@ -124,16 +124,16 @@ Public Class Form1
         If onbatterypower = True Then
             ' BatteryLifePercent is a 0 to 1 fraction. For example, 0.62 becomes 62 and shows the
             ' 060 image.
-            Dim BLP As Single = SystemInformation.PowerStatus.BatteryLifePercent * 100
-            Dim BCS As BatteryChargeStatus = SystemInformation.PowerStatus.BatteryChargeStatus
+            Dim batteryPercent As Single = SystemInformation.PowerStatus.BatteryLifePercent * 100
+            Dim chargeStatus As BatteryChargeStatus = SystemInformation.PowerStatus.BatteryChargeStatus
             ' No battery or unknown status is checked first because the percentage means nothing
             ' then.
-            Select Case BCS
+            Select Case chargeStatus
                 Case BatteryChargeStatus.NoSystemBattery, BatteryChargeStatus.Unknown
                     PictureBox2.Image = My.Resources.Oxygen_Icons_org_Oxygen_Status_battery_missing48
                     Exit Sub
             End Select
-            Select Case BLP
+            Select Case batteryPercent
                 Case 90 To 100
                     PictureBox2.Image = My.Resources.Oxygen_Icons_org_Oxygen_Status_battery_100_48
 
@@ -407,15 +407,15 @@ Public Class Form1
 
     'Get screensavertimeout value set by user
     Private Function GetScreenSaverTimeOut() As Integer
-        Dim tio As Integer
+        Dim timeout As Integer
 
         Try
             ' SPI_GETSCREENSAVETIMEOUT reports seconds, and 0 is treated as no timeout.
-            If NativeMethods.SystemParametersInfoW(SPI_GETSCREENSAVETIMEOUT, 0, tio, 0) Then
-                If tio > 0 Then
+            If NativeMethods.SystemParametersInfoW(SPI_GETSCREENSAVETIMEOUT, 0, timeout, 0) Then
+                If timeout > 0 Then
                     'Valid screensaver value found
                     userscrsavevalueexists = True
-                    Return tio
+                    Return timeout
                 Else
                     'Value exists but is set to zero
                     userscrsavevalueexists = False
@@ -445,13 +445,13 @@ Public Class Form1
                 machineinactivityvalueexists = False
                 Return -1
             Else
-                Dim mval As Integer
-                mval = CInt(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows\CurrentVersion\Policies\System", "InactivityTimeoutSecs", 0))
+                Dim value As Integer
+                value = CInt(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows\CurrentVersion\Policies\System", "InactivityTimeoutSecs", 0))
 
-                If mval > 0 Then
+                If value > 0 Then
                     'Valid inactivity value found
                     machineinactivityvalueexists = True
-                    Return mval
+                    Return value
                 Else
                     'value set to zero, not sure that's valid but just in case
                     machineinactivityvalueexists = False
