@@ -2,16 +2,24 @@
 Public Class WindowTests
 
     <Fact>
-    Public Sub RunAtStartupCreatesAndDeletesTheShortcut()
+    Public Sub RunAtStartupCreatesRefreshesAndDeletesTheShortcut()
         Dim form As Form1 = StartForm1()
         Try
+            Dim shortcut As String() = {
+                "TargetPath=" & IO.Path.Combine(Application.StartupPath, "Unsleeping.exe"),
+                "WorkingDirectory=" & Application.StartupPath,
+                "Description=Startup launcher for Unsleeping"}
             form.RunAtStartupCheckBox.Checked = True
             Raise(form, "RunAtStartupCheckBox_Click", EventArgs.Empty)
 
-            Assert.Equal(New String() {
-                "TargetPath=" & IO.Path.Combine(Application.StartupPath, "Unsleeping.exe"),
-                "WorkingDirectory=" & Application.StartupPath,
-                "Description=Startup launcher for Unsleeping"}, IO.File.ReadAllLines(form.shortcutFilePath))
+            Assert.Equal(shortcut, IO.File.ReadAllLines(form.shortcutFilePath))
+
+            ' A new version refreshes a shortcut that is there.
+            IO.File.WriteAllText(form.shortcutFilePath, "")
+            form = StartForm1("0.9.0.0")
+
+            Assert.True(form.RunAtStartupCheckBox.Checked)
+            Assert.Equal(shortcut, IO.File.ReadAllLines(form.shortcutFilePath))
 
             form.RunAtStartupCheckBox.Checked = False
             Raise(form, "RunAtStartupCheckBox_Click", EventArgs.Empty)
